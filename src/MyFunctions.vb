@@ -211,7 +211,7 @@ Public Module MyFunctions
     End Function
 
     Public Function LoadTheRates()
-        Dim url_base As String = "https://www.ecb.europa.eu/stats/eurofxref/"
+        Dim url_base As String = My.Settings.RateUrl
         Dim url_file As String = "eurofxref-hist.xml"
         Dim full_url As String = Nothing
         Dim readme_file As String

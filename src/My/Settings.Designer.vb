@@ -139,6 +139,18 @@ Namespace My
                 Me("ShowUpdateMessages") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.ecb.europa.eu/stats/eurofxref/")>  _
+        Public Property RateUrl() As String
+            Get
+                Return CType(Me("RateUrl"),String)
+            End Get
+            Set
+                Me("RateUrl") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
