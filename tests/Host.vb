@@ -78,8 +78,10 @@ Friend Module Host
     ''' <summary>Opens the settings dialog as =XcelPack1() does.</summary>
     Public Function OpenSettings() As Global.XcelPack1.frmSettings
         Global.XcelPack1.MyFunctions.XcelPack1()
-        Application.DoEvents()
-        Return Application.OpenForms.OfType(Of Global.XcelPack1.frmSettings)().Single()
+        Dim form = Application.OpenForms.OfType(Of Global.XcelPack1.frmSettings)().Single()
+        ' What the window manager does when the user brings the dialog to the front; Xvfb has none.
+        GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {EventArgs.Empty})
+        Return form
     End Function
 End Module
 

@@ -18,6 +18,7 @@ Public Class WorksheetTests
         Assert.Equal(1.1047, XRate("EUR", "USD", #8/1/2016#))
         Assert.Equal(1.30579, XRate("GBP", "USD", #8/1/2016#))
         Assert.Equal(0.00965, XRate("JPY", "CHF", #8/1/2016#))
+        Assert.Equal(1.0, XRate("chf", "CHF", #8/1/2016#))
         Assert.Equal(1.0, XRate("CHF", "CHF", #8/1/2016#))
         Assert.Equal(0.0, XRate("USD", "EUR", #7/30/2016#))
     End Sub
