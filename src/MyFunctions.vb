@@ -206,6 +206,8 @@ Public Module MyFunctions
             Else
                 ReadRate = "Unknown"
             End If
+        Else
+            ReadRate = "Unknown"
         End If
 
     End Function
@@ -356,6 +358,7 @@ Public Module MyFunctions
                 Case "SAME"
                     If the_origin <> the_target Then
                         Console.WriteLine("The rate is: 1,00000")
+                        the_rate = 1
                     Else
                         the_rate = 1
                     End If
