@@ -3,7 +3,7 @@
 # type formulas such as =XcelPack1() or =XRate("USD";"EUR";"2016-08-01"), Ctrl-D ends. The server stops with it.
 set -e
 cd "$(dirname "$0")"
-dotnet build src -nologo -v q
+out=$(dotnet build src -nologo -v q) || { echo "$out"; exit 1; }
 exe=$PWD/stubs/bin/Debug/net48/Excel.exe
 # Mono reads no user setting from Excel.exe.config: RateUrl goes into the user's own settings file and
 # is pointed at the stand-in ECB server on each start, also after the add-in reset its settings.
