@@ -9,7 +9,7 @@ exe=$PWD/stubs/bin/Debug/net48/Excel.exe
 # is pointed at the stand-in ECB server on each start, also after the add-in reset its settings.
 cfg=${XDG_DATA_HOME:-$HOME/.local/share}/Excel/Excel.exe_Url_$(printf 'file://%s' "$exe" | sha1sum | cut -c1-40)
 mkdir -p "$cfg"
-[ -f "$cfg/user.config" ] || echo '<configuration><userSettings><XcelPack1.My.MySettings><setting name="RateUrl" serializeAs="String"><value>https://www.ecb.europa.eu/stats/eurofxref/</value></setting></XcelPack1.My.MySettings></userSettings></configuration>' > "$cfg/user.config"
+[ -f "$cfg/user.config" ] || echo '<configuration><userSettings><XcelPack1.My.MySettings><setting name="RateUrl" serializeAs="String"><value>http://127.0.0.1:8765/</value></setting></XcelPack1.My.MySettings></userSettings></configuration>' > "$cfg/user.config"
 sed -i 's#https://www.ecb.europa.eu/stats/eurofxref/#http://127.0.0.1:8765/#' "$cfg/user.config"
 python3 -m http.server 8765 --bind 127.0.0.1 --directory stubs/ecb >/dev/null 2>&1 &
 trap "kill $!" EXIT
