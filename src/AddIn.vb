@@ -33,15 +33,13 @@ Public Class AddIn
         If Len(Trim(My.Settings.RatePath)) = 0 Then
             My.Settings.RatePath = My.Computer.FileSystem.SpecialDirectories.Temp
             My.Settings.Save()
-
-        Else
-            If My.Settings.AutoUpdates Then
-                LoadTheRates()
-            End If
-
-            Load_XmlFile()
-
         End If
+
+        If My.Settings.AutoUpdates Then
+            LoadTheRates()
+        End If
+
+        Load_XmlFile()
 
     End Sub
 
@@ -52,7 +50,7 @@ Public Class AddIn
         Application.StatusBar = validation_message
     End Sub
 
-    Private Sub Application_SheetCalculate() Handles Application.WorkbookSync
+    Private Sub Application_SheetCalculate() Handles Application.SheetCalculate
         Application.StatusBar = "Wechselkursberechnung läuft ..."
     End Sub
 

@@ -115,7 +115,7 @@ Public Module MyFunctions
     Public Function XRate_AVG_Week(ByVal Origin As String, ByVal Target As String, ByVal YearTemp As String, ByVal WeekTemp As String) As String
 
         Dim week_start_date As Date = GetWeekStartDate(WeekTemp, YearTemp)
-        Dim week_end_date As Date = week_start_date.AddDays(7)
+        Dim week_end_date As Date = week_start_date.AddDays(6)
 
         Dim week_start_date_string = week_start_date.ToString("yyyy-MM-dd")
         Dim week_end_date_string = week_end_date.ToString("yyyy-MM-dd")
@@ -295,10 +295,10 @@ Public Module MyFunctions
             Dim date_yyyy_mm_dd As String = the_date_temp.ToString("yyyy-MM-dd")
 
             If UCase(the_origin) <> UCase(the_target) Then
-                If the_origin = "EUR" Then
+                If UCase(the_origin) = "EUR" Then
                     the_case = "EUR_ORIGIN"
                 Else
-                    If the_target = "EUR" Then
+                    If UCase(the_target) = "EUR" Then
                         the_case = "EUR_TARGET"
                     Else
                         the_case = "TWO_RATES"
@@ -399,7 +399,7 @@ Public Module MyFunctions
         Loop
 
         If CalcAverage Then
-            the_rate = All_Rates / Count
+            the_rate = If(Count > 0, All_Rates / Count, 0)
             the_rate = Math.Round(the_rate, 5)
             If the_target <> the_origin Then
                 Return the_rate

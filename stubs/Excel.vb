@@ -2,8 +2,9 @@
 ' be had here. It loads the add-in given as its argument, hands out its Application object, calls
 ' AutoOpen on each IExcelAddIn class, then evaluates formulas read from standard input, one a line,
 ' as typed into a cell: =NAME(arg;arg;...), text quoted or bare, dates as yyyy-mm-dd. It prints the
-' value and the status bar after AfterCalculate and SheetSelectionChange. A WinForms message loop
-' runs meanwhile, so the add-in's dialogs can be used; AutoClose is called at the end of input.
+' value and the status bar after SheetCalculate, AfterCalculate and SheetSelectionChange. A WinForms
+' message loop runs meanwhile, so the add-in's dialogs can be used; AutoClose is called at the end of
+' input.
 Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports System.Threading
@@ -66,6 +67,8 @@ Module Program
             Console.WriteLine("#VALUE!")
             Return
         End Try
+        Host.RaiseSheetCalculate(Nothing)
+        Console.WriteLine("Statusleiste: " & CStr(Host.StatusBar))
         Host.RaiseAfterCalculate()
         Console.WriteLine("Statusleiste: " & CStr(Host.StatusBar))
         Host.RaiseSheetSelectionChange(Nothing, New Excel.Range())

@@ -8,10 +8,14 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Class Application
         Public Event SheetSelectionChange(Sh As Object, Target As Range)
-        Public Event WorkbookSync()
+        Public Event SheetCalculate(Sh As Object)
         Public Event AfterCalculate()
 
         Public Property StatusBar As Object
+
+        Public Sub RaiseSheetCalculate(Sh As Object)
+            RaiseEvent SheetCalculate(Sh)
+        End Sub
 
         Public Sub RaiseAfterCalculate()
             RaiseEvent AfterCalculate()

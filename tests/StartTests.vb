@@ -5,12 +5,12 @@ Public Class StartTests
     Inherits AddInTest
 
     <Fact>
-    Public Sub FirstStartCountsAndTakesTheTempFolder()
+    Public Sub FirstStartCountsTakesTheTempFolderAndLoadsTheRates()
         Settings.RatePath = ""
         Settings.Save()
         file_loaded = False
         Assert.Empty(Start())
-        Assert.Equal(0.0, XRate("USD", "EUR", #8/1/2016#))
+        Assert.Equal(0.90522, XRate("USD", "EUR", #8/1/2016#))
         Settings.Reload()
         Assert.Equal(1, Settings.LicenseStart)
         Assert.Equal(Path.GetTempPath().TrimEnd("/"c), Settings.RatePath.TrimEnd("/"c))
@@ -28,6 +28,7 @@ Public Class StartTests
         Settings.AutoUpdates = False
         Settings.Save()
         Assert.StartsWith("Die aktuellen Umrechnungskurse wurden nicht gefunden", Start().Single())
+        Assert.Equal(0.0, XRate("USD", "EUR", #8/1/2016#))
     End Sub
 
     <Fact>

@@ -16,6 +16,8 @@ Public Class WorksheetTests
     <Fact>
     Public Sub RateRules()
         Assert.Equal(1.1047, XRate("EUR", "USD", #8/1/2016#))
+        Assert.Equal(1.1047, XRate("eur", "USD", #8/1/2016#))
+        Assert.Equal(0.90522, XRate("USD", "eur", #8/1/2016#))
         Assert.Equal(1.30579, XRate("GBP", "USD", #8/1/2016#))
         Assert.Equal(0.00965, XRate("JPY", "CHF", #8/1/2016#))
         Assert.Equal(1.0, XRate("chf", "CHF", #8/1/2016#))
@@ -46,8 +48,8 @@ Public Class WorksheetTests
     End Sub
 
     <Fact>
-    Public Sub WeeklyAverageFromMondayForEightDays()
-        Assert.Equal("1.10917", XRate_AVG_Week("EUR", "USD", "2016", "31"))
+    Public Sub WeeklyAverageFromMondayForSevenDays()
+        Assert.Equal("1.11006", XRate_AVG_Week("EUR", "USD", "2016", "31"))
     End Sub
 
     <Fact>
