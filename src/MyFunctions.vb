@@ -114,14 +114,8 @@ Public Module MyFunctions
     <ExcelDna.Integration.ExcelFunction(Description:="Zeigt den wöchentlichen, durchschnittlichen Wechselkurs einer Quellwährung in eine Zielwährung für eine angegebene Kalenderwoche an", Category:="XcelPack1")>
     Public Function XRate_AVG_Week(ByVal Origin As String, ByVal Target As String, ByVal YearTemp As String, ByVal WeekTemp As String) As String
 
-        Dim week_start_date As Date = GetWeekStartDate(WeekTemp, YearTemp)
-        Dim week_end_date As Date = week_start_date.AddDays(6)
-
-        Dim week_start_date_string = week_start_date.ToString("yyyy-MM-dd")
-        Dim week_end_date_string = week_end_date.ToString("yyyy-MM-dd")
-
-        Dim DateBegin As Date = Date.Parse(week_start_date_string)
-        Dim DateEnd As Date = Date.Parse(week_end_date_string)
+        Dim DateBegin As Date = GetWeekStartDate(WeekTemp, YearTemp)
+        Dim DateEnd As Date = DateBegin.AddDays(6)
 
         If ValidateDates(DateBegin) Then
             If ValidateDates(DateEnd) Then
@@ -176,7 +170,7 @@ Public Module MyFunctions
         res_node = the_doc.SelectSingleNode(xpath_text, nsmgr)
 
         If Not (IsNothing(res_node)) Then
-            ReadRate_old = res_node.Attributes("rate").Value.ToString
+            ReadRate_old = res_node.Attributes("rate").Value
         Else
             ReadRate_old = "Unknown"
         End If
@@ -213,10 +207,7 @@ Public Module MyFunctions
     End Function
 
     Public Function LoadTheRates()
-        Dim url_base As String = My.Settings.RateUrl
         Dim url_file As String = "eurofxref-hist.xml"
-        Dim full_url As String = Nothing
-        Dim readme_file As String
         Dim WC As New System.Net.WebClient()
         Dim objFrmSettings As New frmSettings
 
@@ -225,9 +216,7 @@ Public Module MyFunctions
                 If (Directory.Exists(My.Settings.RatePath)) Then
 
                     Directory.SetCurrentDirectory(My.Settings.RatePath)
-                    full_url = url_base & url_file
-                    readme_file = WC.DownloadString(full_url)
-                    WriteAllText(url_file, readme_file)
+                    WriteAllText(url_file, WC.DownloadString(My.Settings.RateUrl & url_file))
 
                     GetLastRateDate()
 
@@ -270,7 +259,7 @@ Public Module MyFunctions
         res_node = doc.SelectSingleNode(xpath_text, nsmgr)
 
         If Not (IsNothing(res_node)) Then
-            LastDate = res_node.Attributes("time").Value.ToString
+            LastDate = res_node.Attributes("time").Value
             LastDate_Converted = DateTime.Parse(LastDate)
         Else
             LastDate = "Unknown."
@@ -379,7 +368,6 @@ Public Module MyFunctions
         Dim All_Rates As Double = 0
 
         Do Until test_date > end_date
-            Dim date_yyyy_mm_dd As String = test_date.ToString("yyyy-MM-dd")
             CalculateRate(the_origin, the_target, test_date)
             If Not CalcAverage Then
                 If the_rate <> 0 Then
@@ -410,8 +398,8 @@ Public Module MyFunctions
 
     Private Function GetWeekStartDate(ByVal weekNumber As Integer, ByVal year As Integer) As Date
         Dim myKalenderWoche As Date = New Date(year, 1, 1)
-        Dim MyWeekNo As Date = myKalenderWoche.AddDays((weekNumber - 1) * 7)
-        myKalenderWoche = MyWeekNo.AddDays(-MyWeekNo.DayOfWeek + 1)
+        Dim MyDayInWeek As Date = myKalenderWoche.AddDays((weekNumber - 1) * 7)
+        myKalenderWoche = MyDayInWeek.AddDays(-MyDayInWeek.DayOfWeek + 1)
         Return myKalenderWoche
     End Function
 
