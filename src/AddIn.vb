@@ -10,7 +10,6 @@ Public Class AddIn
 
     Public Sub AutoOpen() Implements IExcelAddIn.AutoOpen
 
-        Dim objFrmSettings As New frmSettings
         Dim StartCounter As Integer
 
         Application = ExcelDnaUtil.Application

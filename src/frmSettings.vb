@@ -46,8 +46,7 @@ Public Class frmSettings
 
     Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         MyFunctions.GetLastRateDate()
-        Dim x As String = MyFunctions.LastDate
-        MsgBox("Die aktuell geladenen Wechselkurse sind vom " & x & ".")
+        MsgBox("Die aktuell geladenen Wechselkurse sind vom " & MyFunctions.LastDate & ".")
     End Sub
 
     Private Sub frmSettings_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -62,8 +61,8 @@ Public Class frmSettings
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         ' The licence dialog is modeless, so lblLicense is not refreshed when it closes.
-        Dim x As New frmAddLicense
-        x.Show()
+        Dim objFrmAddLicense As New frmAddLicense
+        objFrmAddLicense.Show()
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
